@@ -8,7 +8,8 @@ Public Class Form1Tests
     Private ReadOnly pdftk As String = Path.Combine(dir, "pdftk.exe")
     Private ReadOnly a As String = Path.Combine(dir, "data", "a.pdf")
     Private ReadOnly b As String = Path.Combine(dir, "data", "b.pdf")
-    ' The message of each message box, or the title of each other window, as it was closed.
+    ' The message of each message box (Mono's keeps it in msgbox_text), or the title of each
+    ' other window, as it was closed.
     Private ReadOnly shown As New List(Of String)
     ' What the next file dialog chooses.
     Private choose As String
