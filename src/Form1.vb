@@ -104,7 +104,7 @@ Public Class Form1
             Dim strOutBuf As String = ""
             Dim strKey As String = ""
 
-            Dim strBookmarkTitlel As String = ""
+            Dim strBookmarkTitle As String = ""
             For i As Integer = 0 To strArr.Length - 1
 
                 Dim strLine As String = strArr(i).Trim
@@ -147,14 +147,14 @@ Public Class Form1
 
                     Case "BookmarkTitle"
 
-                        strBookmarkTitlel = strDate
+                        strBookmarkTitle = strDate
 
                     Case "BookmarkLevel"
 
                         ' Indent by one tab per bookmark level. This relies on BookmarkTitle
                         ' coming before its BookmarkLevel. For example, level 2 with title Intro,
                         ' then page 5, gives two tabs, Intro, a tab, 5 and CRLF.
-                        strOutBuf &= New String(ControlChars.Tab, CType(strDate, Integer)) & strBookmarkTitlel & vbTab
+                        strOutBuf &= New String(ControlChars.Tab, CType(strDate, Integer)) & strBookmarkTitle & vbTab
 
                     Case "BookmarkPageNumber"
 
