@@ -113,13 +113,13 @@ Public Class Form1
                 ' Every non-blank line must contain a colon. Otherwise IndexOf gives -1, Substring
                 ' throws, and the rest of the batch is abandoned.
                 Dim strTitle As String = strLine.Substring(0, strLine.IndexOf(":")).Trim
-                Dim strDate As String = strLine.Substring(strLine.IndexOf(":") + 1).Trim
+                Dim strData As String = strLine.Substring(strLine.IndexOf(":") + 1).Trim
 
                 Select Case strTitle
 
                     Case "InfoKey"
 
-                        strKey = strDate
+                        strKey = strData
 
                     Case "InfoValue"
 
@@ -128,38 +128,38 @@ Public Class Form1
                         Select Case strKey
 
                             Case "Creator"
-                                strOutBuf &= "Creator" & vbTab & strDate & vbCrLf
+                                strOutBuf &= "Creator" & vbTab & strData & vbCrLf
                             Case "Title"
-                                strOutBuf &= "Title" & vbTab & strDate & vbCrLf
+                                strOutBuf &= "Title" & vbTab & strData & vbCrLf
                             Case "Producer"
-                                strOutBuf &= "Producer" & vbTab & strDate & vbCrLf
+                                strOutBuf &= "Producer" & vbTab & strData & vbCrLf
                             Case "Author"
-                                strOutBuf &= "Author" & vbTab & strDate & vbCrLf
+                                strOutBuf &= "Author" & vbTab & strData & vbCrLf
                             Case "Keywords"
-                                strOutBuf &= "Keywords" & vbTab & strDate & vbCrLf
+                                strOutBuf &= "Keywords" & vbTab & strData & vbCrLf
                             Case "NumberOfPages"
-                                strOutBuf &= "NumberOfPages" & vbTab & strDate & vbCrLf
+                                strOutBuf &= "NumberOfPages" & vbTab & strData & vbCrLf
                         End Select
 
                     Case "NumberOfPages"
 
-                        strOutBuf &= "NumberOfPages" & vbTab & strDate & vbCrLf
+                        strOutBuf &= "NumberOfPages" & vbTab & strData & vbCrLf
 
                     Case "BookmarkTitle"
 
-                        strBookmarkTitle = strDate
+                        strBookmarkTitle = strData
 
                     Case "BookmarkLevel"
 
                         ' Indent by one tab per bookmark level. This relies on BookmarkTitle
                         ' coming before its BookmarkLevel. For example, level 2 with title Intro,
                         ' then page 5, gives two tabs, Intro, a tab, 5 and CRLF.
-                        strOutBuf &= New String(ControlChars.Tab, CType(strDate, Integer)) & strBookmarkTitle & vbTab
+                        strOutBuf &= New String(ControlChars.Tab, CType(strData, Integer)) & strBookmarkTitle & vbTab
 
                     Case "BookmarkPageNumber"
 
                         ' Ends the bookmark line started at the BookmarkLevel case.
-                        strOutBuf &= strDate & vbCrLf
+                        strOutBuf &= strData & vbCrLf
 
                 End Select
 
