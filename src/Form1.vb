@@ -87,7 +87,7 @@ Public Class Form1
         Try
 
             'PDFTKコマンド実行
-            Dim rc As Integer = Shell("""" & TextBox3.Text.Trim & """ """ & strPathIn & """ dump_data output """ & strPathOut & """", AppWinStyle.Hide, True)
+            Shell("""" & TextBox3.Text.Trim & """ """ & strPathIn & """ dump_data output """ & strPathOut & """", AppWinStyle.Hide, True)
 
             ' Shell waits for pdftk to exit, so the output file is complete here. It is read as
             ' code page 932, Shift_JIS.
